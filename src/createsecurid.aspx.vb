@@ -27,6 +27,12 @@ Partial Public Class logins_createsecurid
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono's Control has no ValidateRequestMode, so the page holds it; web.config's requestValidationMode
+    ''' 2.0 is what lets posted markup through to SecurIDUserID.Text there.
+    ''' </summary>
+    Public Shadows Property ValidateRequestMode As UI.ValidateRequestMode
+
     Private Sub SaveButton_Click(sender As Object, e As EventArgs) Handles SaveButton.Click
         Passwordstate.User.UpdateSecurIDUsername(SecurIDUserID.Text)
 
