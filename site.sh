@@ -10,8 +10,10 @@ export SITE_URL=http://127.0.0.1:$PORT SITE_DIR=$RUN/site
 
 start() {
     dotnet build src/App.vbproj
+    npm ci --no-audit --no-fund
     rm -rf "$RUN" && mkdir -p "$SITE_DIR"
-    cp -r src/bin src/App_Data src/web.config src/PrecompiledApp.config "$SITE_DIR"
+    cp -r src/bin src/App_Data src/App_JScript src/App_Themes src/images src/web.config src/PrecompiledApp.config "$SITE_DIR"
+    cp node_modules/jquery/jquery.min.js "$SITE_DIR/App_JScript/jquery-1.9.1.min.js"
     cat > "$RUN/nginx.conf" <<CONF
 pid $RUN/nginx.pid;
 error_log $RUN/nginx.log;
