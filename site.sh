@@ -56,6 +56,6 @@ test)
     start
     trap stop EXIT
     dotnet build tests/Tests.vbproj
-    mono ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe tests/bin/Tests.dll ;;
+    mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe tests/bin/Tests.dll ;;
 *) echo "usage: $0 start|stop|test" >&2; exit 2 ;;
 esac

@@ -28,8 +28,8 @@ Partial Public Class logins_createsecurid
     End Sub
 
     ''' <summary>
-    ''' Mono's Control has no ValidateRequestMode, so the page holds it; web.config's requestValidationMode
-    ''' 2.0 is what lets posted markup through to SecurIDUserID.Text there.
+    ''' Mono's Control has no ValidateRequestMode, so the page holds the value; on Mono, web.config's
+    ''' requestValidationMode 2.0 is what lets posted markup through to SecurIDUserID.Text.
     ''' </summary>
     Public Shadows Property ValidateRequestMode As UI.ValidateRequestMode
 
