@@ -53,8 +53,8 @@ case "$1" in
 start) start && echo "Serving on $SITE_URL" ;;
 stop) stop ;;
 test)
-    start
     trap stop EXIT
+    start
     dotnet build tests/Tests.vbproj
     mono "${NUGET_PACKAGES:-$HOME/.nuget/packages}"/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe tests/bin/Tests.dll ;;
 *) echo "usage: $0 start|stop|test" >&2; exit 2 ;;
