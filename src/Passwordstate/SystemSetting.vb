@@ -3,7 +3,7 @@ Namespace Passwordstate
 
         ''' <summary>
         ''' While the system is in maintenance mode, sends the user to the maintenance page, except
-        ''' from admin pages, so that an administrator can still switch it off.
+        ''' from admin pages.
         ''' </summary>
         Public Shared Sub CheckMaintenanceModeStatus(ByVal AdminPage As Boolean)
             Dim settings = XDocument.Load(HttpContext.Current.Server.MapPath("~/App_Data/Passwordstate.xml")).Root.<SystemSettings>
