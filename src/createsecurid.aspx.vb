@@ -17,7 +17,7 @@ Partial Public Class logins_createsecurid
             DialogTitleLabel.Text = HttpUtility.HtmlEncode(Session("DialogTitle"))
 
             ' With no logo file name in session, the default dialog logo from the markup stays.
-            If Session("DialogLogoFileName").ToString <> "" Then
+            If CStr(Session("DialogLogoFileName")) <> "" Then
                 Logo.Attributes("src") = "/images/logos/" & Session("DialogLogoFileName").ToString
             End If
 

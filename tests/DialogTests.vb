@@ -45,6 +45,7 @@ Public Class DialogTests
         Dim page = OpenDialog("HALO\jsmith")
         Assert.Contains("value=""jsmith"" name=""SecurIDUserID""", page)
         Assert.Contains("<span id=""DialogTitleLabel"">Set SecurID</span>", page)
+        Assert.Contains("<img src=""/images/logos/dialog_logo.png"" id=""Logo""", page)
     End Sub
 
     <Fact>
